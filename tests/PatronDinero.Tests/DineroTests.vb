@@ -1,0 +1,20 @@
+Public Class DineroTests
+
+    Private Shared Sub CulturaDelHilo(ByVal nombreCultura As String)
+        Globalization.CultureInfo.CurrentCulture = New Globalization.CultureInfo(nombreCultura)
+    End Sub
+
+    <Fact>
+    Public Sub J1_CrearUnaCantidad()
+        CulturaDelHilo("es-ES")
+        Dim d As New Dinero(12.345D, "ES-es")
+        Assert.Equal(12.345D, d.ValorSinRedondear)
+        Assert.Equal("es-ES", d.CultureName)
+        Assert.Equal("es-ES", New Dinero(5L).CultureName)
+        Assert.Throws(Of ArgumentNullException)(Function() New Dinero(1D, ""))
+        Assert.Throws(Of ArgumentException)(Function() New Dinero(1D, "es-419"))
+        Assert.Throws(Of ArgumentException)(Function() New Dinero(1D, "xx-YY"))
+        Assert.Throws(Of ArgumentOutOfRangeException)(Function() New Dinero(10000000000000000000D, "es-ES"))
+    End Sub
+
+End Class
