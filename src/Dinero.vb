@@ -1,7 +1,8 @@
 ''' <summary>
 ''' Dinero stores a sum as a signed whole part in _ParteEntera and the size of the fraction, scaled
-''' by one thousand million, in _ParteDecimal. Only the whole part carries the sign. For example,
-''' 12.345 is kept as 12 and 345000000, and -3.25 as -3 and 250000000. Every value is bound to a
+''' by one thousand million, in _ParteDecimal. The whole part carries the sign, or the fraction when
+''' the whole part is 0. For example, 12.345 is kept as 12 and 345000000, -3.25 as -3 and 250000000,
+''' and -0.5 as 0 and -500000000. Every value is bound to a
 ''' culture. Arithmetic and ordering accept two sums only when their cultures give the same ISO
 ''' currency code.
 ''' </summary>
@@ -16,8 +17,8 @@ Public Structure Dinero
     ''' </summary>
     Private _ParteEntera As Int64
     ''' <summary>
-    ''' Holds the fraction's magnitude in units of 10^-9, always from 0 to 999999999. Digits past
-    ''' the ninth decimal are dropped, not rounded.
+    ''' Holds the fraction in units of 10^-9: its magnitude, from 0 to 999999999, or when the whole
+    ''' part is 0 the signed fraction. Digits past the ninth decimal are dropped, not rounded.
     ''' </summary>
     Private _ParteDecimal As Int32
     ''' <summary>
@@ -89,7 +90,7 @@ Public Structure Dinero
             ' Dividing an integer by an integer with / gives a Double, and CDec brings it back to
             ' Decimal. Nine digits survive that trip because CDec keeps fifteen significant
             ' digits. The result is never negative: 250000000 gives 0.25.
-            Return CDec(Me._ParteDecimal / _UNO_SEGUIDO_NUEVE_CEROS)
+            Return CDec(Math.Abs(Me._ParteDecimal) / _UNO_SEGUIDO_NUEVE_CEROS)
         End Get
         Private Set(value As Decimal)
             If (value = Decimal.Zero) Then
@@ -141,8 +142,9 @@ Public Structure Dinero
     Public Function IsPositivo() As Boolean
         Dim returnValue As Boolean = False
 
-        ' Zero counts as positive, so IsNegativo is False for it.
-        If (Me.ValorParteEntera >= 0) Then
+        ' Zero counts as positive, so IsNegativo is False for it. With no whole part, the fraction
+        ' carries the sign.
+        If (Me.ValorParteEntera > 0 OrElse (Me.ValorParteEntera = 0 AndAlso Me._ParteDecimal >= 0)) Then
             returnValue = True
         End If
 
@@ -589,7 +591,7 @@ Public Structure Dinero
 
         'Decimales el d1 y el d2
         Dim d1Decimal As Decimal = d1.ValorParteDecimal()
-        ' The fraction is kept as a magnitude, so it takes the whole part's sign before the sum.
+        ' ValorParteDecimal is the fraction's size, so it takes the sum's sign before the sum.
         ' For -3.25 + 1.5, the whole parts give -2 and the fractions give -0.25 + 0.5 = 0.25, so
         ' the total is -1.75.
         If (Not d1.IsPositivo()) Then
@@ -1625,11 +1627,11 @@ CType(System.Globalization.NumberFormatInfo.CurrentInfo.NegativeSign, Char)
         ' ' en ese caso se mete un 0 detrás del signo
         If _
             s.IndexOf(positiveSign & separadorDeDecimal, StringComparison.OrdinalIgnoreCase) = 0 Then
-            s = positiveSign & "0" & s.Substring(2, s.Length - 2)
+            s = positiveSign & "0" & s.Substring(1, s.Length - 1)
         End If
         If _
             s.IndexOf(isNegativeSign & separadorDeDecimal, StringComparison.OrdinalIgnoreCase) = 0 Then
-            s = isNegativeSign & "0" & s.Substring(2, s.Length - 2)
+            s = isNegativeSign & "0" & s.Substring(1, s.Length - 1)
         End If
 
         ' '' No se permiten dos separadores de grupos seguidos
@@ -1909,6 +1911,10 @@ CType(System.Globalization.NumberFormatInfo.CurrentInfo.NegativeSign, Char)
                 ' Floor drops every digit past the ninth: 750000001.9 becomes 750000001. The
                 ' result is below 10^9, so it fits Int32.
                 returnValue = Convert.ToInt32(Math.Floor(parteDecimal))
+                ' With no whole part to carry the sign, the fraction keeps it: -0.5 gives -500000000.
+                If (parteEntera = 0 AndAlso value < Decimal.Zero) Then
+                    returnValue = -returnValue
+                End If
             End If
 
             Return returnValue
@@ -2427,9 +2433,9 @@ CType(System.Globalization.NumberFormatInfo.CurrentInfo.NegativeSign, Char)
         decimalEntero = CType(Me.ValorParteEntera, Decimal)
         decimalParteDecimal = Me.ValorParteDecimal
 
-        ' The fraction is stored unsigned, so it takes the whole part's sign: -3 and 0.25 rebuild
-        ' -3.25.
-        If (decimalEntero < Decimal.Zero) Then
+        ' ValorParteDecimal is the fraction's size, so it takes the sign of the sum: -3 and 0.25
+        ' rebuild -3.25, and 0 with a negative fraction rebuilds -0.5.
+        If (Not Me.IsPositivo()) Then
             decimalParteDecimal = Decimal.Negate(decimalParteDecimal)
         End If
 

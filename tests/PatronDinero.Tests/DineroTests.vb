@@ -17,4 +17,18 @@ Public Class DineroTests
         Assert.Throws(Of ArgumentOutOfRangeException)(Function() New Dinero(10000000000000000000D, "es-ES"))
     End Sub
 
+    <Fact>
+    Public Sub SumasEntreMenosUnoYCeroGuardanElSigno()
+        CulturaDelHilo("es-ES")
+        Dim mediaNegativa As New Dinero(-0.5D, "es-ES")
+        Assert.Equal("-0,50 €", mediaNegativa.ToString())
+        Assert.True(mediaNegativa.IsNegativo())
+        Assert.Equal("-0,50 €", (New Dinero(0.25D, "es-ES") - New Dinero(0.75D, "es-ES")).ToString())
+        Assert.Equal("4,50 €", (New Dinero(5D, "es-ES") - New Dinero(0.5D, "es-ES")).ToString())
+        Assert.Equal("-1,00 €", (mediaNegativa * 2D).ToString())
+        Assert.Equal("-0,50 €", Dinero.Parse("-0,5").ToString())
+        Assert.Equal("-0,50 €", Dinero.Parse("-,5").ToString())
+        Assert.Equal("0,50 €", Dinero.Parse("+,5").ToString())
+    End Sub
+
 End Class
