@@ -608,9 +608,8 @@ Public Structure Dinero
         ' ArgumentOutOfRangeException.
         returnValue = (d1entera + d2entera) + (d1Decimal + d2Decimal)
 
-        ' The widening conversion from Decimal binds the result to the thread's current culture,
-        ' not to the culture of d1 or d2.
-        Dim temporal As Dinero = CType(returnValue, Dinero)
+        ' The result keeps the culture of d1, whatever the thread's culture.
+        Dim temporal As New Dinero(returnValue, d1.CultureInfo)
 
         Return temporal
 
@@ -738,8 +737,8 @@ Public Structure Dinero
         'D1 * D2 
         returnValue = d1entera * d2entera + d1entera * d2Decimal + d1Decimal * d2entera + d1Decimal * d2Decimal
 
-        ' As in Add, the result takes the thread's current culture.
-        Dim temporal As Dinero = CType(returnValue, Dinero)
+        ' As in Add, the result keeps the culture of d1.
+        Dim temporal As New Dinero(returnValue, d1.CultureInfo)
 
         Return temporal
     End Function
@@ -807,7 +806,7 @@ Public Structure Dinero
         Call Dinero.ComprobacionMismaMoneda(d1, d2)
 
         ' El divisor no puede ser cero
-        If (d2 = 0) Then
+        If (d2.Valor = Decimal.Zero) Then
             Throw New DivideByZeroException("El divisor es cero")
         End If
 
@@ -854,7 +853,7 @@ Public Structure Dinero
         ' nine decimals, so 1 / 3 is stored as 0.333333333.
         returnValue = dividendo / divisor
 
-        Dim temporal As Dinero = CType(returnValue, Dinero)
+        Dim temporal As New Dinero(returnValue, d1.CultureInfo)
 
         Return temporal
     End Function
@@ -1012,10 +1011,8 @@ Public Structure Dinero
     ''' <param name="d">el valor del dinero para calcular el número inverso</param>
     ''' <returns>El inverso del número</returns>
     Public Shared Function NumeroInverso(ByVal d As Dinero) As Dinero
-        ' The 1 takes the thread's current culture, so d must share that culture's currency or
-        ' InvalidOperationException is thrown. A zero d then raises DivideByZeroException in
-        ' Divide.
-        Return Dinero.Divide(CType(1, Dinero), d)
+        ' The 1 takes the culture of d. A zero d raises DivideByZeroException in Divide.
+        Return Dinero.Divide(New Dinero(1L, d.CultureInfo), d)
     End Function
 
     Public Shared Function Round(ByVal d As Dinero) As Dinero
@@ -1147,15 +1144,15 @@ Public Structure Dinero
 
     Public Shared Function Pow(ByVal d1 As Dinero, ByVal d2 As Dinero) As Dinero
 
-        ' A zero base returns Zero before the currency check, so 0 ^ 0 gives 0. That Zero comes in
-        ' the thread's current culture.
+        ' A zero base returns zero before the currency check, so 0 ^ 0 gives 0, in the culture of
+        ' d1.
         If d1.IsZero() Then
-            Return Dinero.Zero
+            Return New Dinero(Decimal.Zero, d1.CultureInfo)
         End If
 
-        ' A zero exponent gives One in the thread's culture, also before the currency check.
+        ' A zero exponent gives one in the culture of d1, also before the currency check.
         If d2.IsZero() Then
-            Return Dinero.One
+            Return New Dinero(Decimal.One, d1.CultureInfo)
         End If
 
         Call Dinero.ComprobacionMismaMoneda(d1, d2)
@@ -1169,7 +1166,7 @@ Public Structure Dinero
         Dim valorPotencia As Decimal = CType(Math.Pow(Convert.ToDouble(val1), Convert.ToDouble(val2)), _
                                              Decimal)
 
-        ' Unlike the other operations, the result keeps d1's culture.
+        ' As in the other operations, the result keeps d1's culture.
         Dim returvValor As New Dinero(valorPotencia, d1.CultureInfo)
         Return returvValor
 
@@ -1179,11 +1176,10 @@ Public Structure Dinero
 
         'Control de errores
         If (d.Valor = Decimal.Zero) Then
-            Return Dinero.Zero
+            Return New Dinero(Decimal.Zero, d.CultureInfo)
         End If
 
-        ' Multiply wraps -1 in d's culture, then builds the product in the thread's current
-        ' culture.
+        ' Multiply wraps -1 in d's culture, and the product keeps d's culture.
         Return Dinero.Multiply(d, Decimal.MinusOne)
     End Function
 
@@ -2293,11 +2289,10 @@ CType(System.Globalization.NumberFormatInfo.CurrentInfo.NegativeSign, Char)
     Public Overloads Function ToString(ByVal format As String) As String
         If (System.String.IsNullOrEmpty(format)) Then
             ' format is a composite format string. "{0:N2}" works, while a bare specifier such as
-            ' "N2" comes back as literal text. The thread's culture is used, not the value's own
-            ' culture.
+            ' "N2" comes back as literal text. The value's own culture is used, as in ToString().
             format = "{0:C}"
         End If
-        Return String.Format(format, Me.ValorSinRedondear)
+        Return String.Format(Me.CultureInfo, format, Me.ValorSinRedondear)
     End Function
 
     ''' <summary>

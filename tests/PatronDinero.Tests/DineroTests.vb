@@ -31,4 +31,24 @@ Public Class DineroTests
         Assert.Equal("0,50 €", Dinero.Parse("+,5").ToString())
     End Sub
 
+    <Fact>
+    Public Sub ResultadosConservanLaCulturaDeLaPrimeraCantidad()
+        CulturaDelHilo("en-US")
+        Dim diez As New Dinero(10D, "es-ES")
+        Dim cuatro As New Dinero(4D, "es-ES")
+        Dim cero As New Dinero(0D, "es-ES")
+        Assert.Equal("14,00 €", (diez + cuatro).ToString())
+        Assert.Equal("6,00 €", (diez - cuatro).ToString())
+        Assert.Equal("40,00 €", (diez * cuatro).ToString())
+        Assert.Equal("2,50 €", (diez / cuatro).ToString())
+        Assert.Equal("10,00 €", (diez - cero).ToString())
+        Assert.Equal("0,25 €", Dinero.NumeroInverso(cuatro).ToString())
+        Assert.Equal("0,00 €", Dinero.Pow(cero, New Dinero(2D, "es-ES")).ToString())
+        Assert.Equal("1,00 €", Dinero.Pow(New Dinero(2D, "es-ES"), cero).ToString())
+        Assert.Equal("12,35 €", New Dinero(12.345D, "es-ES").ToString("{0:C}"))
+        Assert.Throws(Of DivideByZeroException)(Function() diez / cero)
+        CulturaDelHilo("es-ES")
+        Assert.Throws(Of InvalidOperationException)(Function() New Dinero(12.345D, "es-ES") - New Dinero(1D, "en-US"))
+    End Sub
+
 End Class
