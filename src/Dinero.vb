@@ -830,22 +830,12 @@ Public Structure Dinero
 
 
         ' ((DIVIDENDO ENTERO + DIVIDENDO DECIMAL) / (DIVISOR ENTERO + DIVISOR DECIMAL))
-        ' ((DIVIDENDO ENTERO * DIVISOR ENTERO) + (DIVIDENDO ENTERO * DIVISOR DECIMAL) + (DIVIDENDO DECIMAL * DIVISOR ENTERO) + (DIVIDENDO DECIMAL * DIVISOR DECIMAL))
-        ' /   ((DIVISOR ENTERO * DIVISOR ENTERO) + (DIVISOR ENTERO * DIVISOR DECIMAL) + (DIVISOR DECIMAL * DIVISOR ENTERO) + (DIVISOR DECIMAL * DIVISOR DECIMAL))
 
-        Dim divisor As Decimal = d2entera * d2entera + _
-                                 2 * d2entera * d2Decimal + _
-                                 d2Decimal * d2Decimal
+        Dim divisor As Decimal = d2entera + d2Decimal
 
-        ' Dividend and divisor are both multiplied by the divisor: the dividend is d1 * d2 and the
-        ' divisor is d2 squared, so the quotient still equals d1 / d2. For 7.5 / 2.5 that is 18.75
-        ' / 6.25 = 3. Squaring the divisor throws OverflowException once its size passes about
-        ' 2.8e14, far below the Int64 range the type otherwise accepts.
-        Dim dividendo As Decimal = _
-            d1entera * d2entera + _
-            d1entera * d2Decimal + _
-            d1Decimal * d2entera + _
-            d1Decimal * d2Decimal
+        ' Dividend and divisor are the two values rebuilt from their parts, so 7.5 / 2.5 = 3 and
+        ' no intermediate product can overflow.
+        Dim dividendo As Decimal = d1entera + d1Decimal
 
 
         Dim returnValue As Decimal = Nothing
@@ -904,10 +894,10 @@ Public Structure Dinero
     ''' <summary>
     ''' Valor máximo que se puede almacenar en un valor de dinero
     ''' </summary>
-    ''' <value>Un número de Tipo Dinero creado a partir de [Decimal.MaxValue].</value>
+    ''' <value>Un número de Tipo Dinero creado a partir de [Int64.MaxValue].</value>
     Public Shared ReadOnly Property MaxValue() As Dinero
         Get
-            Dim temporal As New Dinero(Decimal.MaxValue)
+            Dim temporal As New Dinero(Int64.MaxValue)
             Return temporal
         End Get
     End Property
@@ -915,10 +905,10 @@ Public Structure Dinero
     ''' <summary>
     ''' Valor mínimo que se puede almacenar en un valor de dinero
     ''' </summary>
-    ''' <value>Un número de Tipo Dinero creado a partir de [Decimal.MinValue].</value>
+    ''' <value>Un número de Tipo Dinero creado a partir de [Int64.MinValue].</value>
     Public Shared ReadOnly Property MinValue() As Dinero
         Get
-            Return New Dinero(Decimal.MinValue)
+            Return New Dinero(Int64.MinValue)
         End Get
     End Property
 
@@ -1066,8 +1056,8 @@ Public Structure Dinero
     ''' <param name="d">Cantidad a redondear</param>
     ''' <returns>Dinero redondeado</returns>
     Public Shared Function DigitosDecimalesAjustarAMoneda(ByVal d As Dinero) As Dinero
-        ' Rounds to whole units by the to-even rule, not to the currency's decimal digits.
-        Return Dinero.Round(d)
+        ' Rounds to the currency's decimal digits by the to-even rule: 2.345 gives 2.34 in es-ES.
+        Return Dinero.Round(d, d.MonedaNumeroDEDecimales())
     End Function
 
     ''' <summary>
@@ -1076,7 +1066,8 @@ Public Structure Dinero
     ''' <returns>Dinero redondeado</returns>
     Public Function DigitosDecimalesAjustarAMoneda() As Dinero
         Dim temporal As New Dinero(Me)
-        temporal = Round(temporal)
+        temporal = Dinero.DigitosDecimalesAjustarAMoneda(temporal)
+        Me._ParteEntera = temporal._ParteEntera
         Me._ParteDecimal = temporal._ParteDecimal
         Return Me
     End Function
@@ -1383,7 +1374,9 @@ Public Structure Dinero
     ''' </summary>
     ''' <returns>Un Int32 hash para este objeto.</returns>
     Public Overrides Function GetHashCode() As Int32
-        Return Me.Valor.GetHashCode() Xor Me.CultureInfo.GetHashCode()
+        ' Hashes the currency, not the culture, as Equals compares it: 1 € in es-ES and in fr-FR
+        ' give the same hash code.
+        Return Me.Valor.GetHashCode() Xor Me.MonedaIsoCurrencySymbol().GetHashCode()
     End Function
 
 

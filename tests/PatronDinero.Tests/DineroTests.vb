@@ -51,4 +51,35 @@ Public Class DineroTests
         Assert.Throws(Of InvalidOperationException)(Function() New Dinero(12.345D, "es-ES") - New Dinero(1D, "en-US"))
     End Sub
 
+    <Fact>
+    Public Sub MaxValueYMinValueSonLosLimitesDeInt64()
+        CulturaDelHilo("es-ES")
+        Assert.Equal(Int64.MaxValue, Dinero.MaxValue.ValorParteEntera)
+        Assert.Equal(Int64.MinValue, Dinero.MinValue.ValorParteEntera)
+        Assert.Equal("es-ES", Dinero.MaxValue.CultureName)
+    End Sub
+
+    <Fact>
+    Public Sub DigitosDecimalesAjustarAMonedaRedondeaALosDigitosDeLaMoneda()
+        CulturaDelHilo("es-ES")
+        Assert.Equal(2.34D, Dinero.DigitosDecimalesAjustarAMoneda(New Dinero(2.345D, "es-ES")).ValorSinRedondear)
+        Assert.Equal(2.36D, Dinero.DigitosDecimalesAjustarAMoneda(New Dinero(2.355D, "es-ES")).ValorSinRedondear)
+        Assert.Equal(3D, New Dinero(2.999D, "es-ES").DigitosDecimalesAjustarAMoneda().ValorSinRedondear)
+        Assert.Equal(-3D, New Dinero(-2.999D, "es-ES").DigitosDecimalesAjustarAMoneda().ValorSinRedondear)
+    End Sub
+
+    <Fact>
+    Public Sub DivideDivisoresGrandes()
+        CulturaDelHilo("es-ES")
+        Assert.Equal(0.333333333D, (New Dinero(1000000000000000D, "es-ES") / New Dinero(3000000000000000D, "es-ES")).ValorSinRedondear)
+        Assert.Equal(3D, (New Dinero(9000000000000000000D, "es-ES") / New Dinero(3000000000000000000D, "es-ES")).ValorSinRedondear)
+    End Sub
+
+    <Fact>
+    Public Sub SumasIgualesDanElMismoHash()
+        CulturaDelHilo("es-ES")
+        Dim conjunto As New HashSet(Of Dinero) From {New Dinero(1D, "es-ES"), New Dinero(1D, "fr-FR")}
+        Assert.Single(conjunto)
+    End Sub
+
 End Class
