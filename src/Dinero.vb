@@ -2123,7 +2123,7 @@ CType(System.Globalization.NumberFormatInfo.CurrentInfo.NegativeSign, Char)
     ''' <param name="value">El byte que se va a convertir</param>
     ''' <returns>La cantidad de dinero</returns>
     ''' <remarks>Se supone valores positivos</remarks>
-    Public Shared Narrowing Operator CType(ByVal value As Byte) As Dinero
+    Public Shared Widening Operator CType(ByVal value As Byte) As Dinero
         Dim d As Dinero = Dinero.Zero
         ' A Byte cannot be negative, so it goes straight into the whole part, in the thread's
         ' current culture.

@@ -248,8 +248,7 @@ Public Class DineroTests
         Assert.Equal(5D, CType(5UL, Dinero).ValorSinRedondear)
         Assert.Equal(1D, CType(True, Dinero).ValorSinRedondear)
         Assert.Equal(0D, CType(False, Dinero).ValorSinRedondear)
-        ' Byte widens to both Int16 and UInt16, so VB's CType finds the Byte operator ambiguous.
-        Assert.Equal(200D, Dinero.op_Explicit(CByte(200)).ValorSinRedondear)
+        Assert.Equal(200D, CType(CByte(200), Dinero).ValorSinRedondear)
         Assert.Throws(Of InvalidCastException)(Function() CType(1.5R, Dinero))
         Assert.Throws(Of InvalidCastException)(Function() CType(1.5F, Dinero))
         Assert.Throws(Of InvalidCastException)(Function() CType("a"c, Dinero))
