@@ -98,7 +98,7 @@ Public Class DineroTests
         CulturaDelHilo("es-ES")
         Assert.Equal(3D, (Euros(7.5D) / Euros(2.5D)).ValorSinRedondear)
         Assert.Equal(0.333333333D, Dinero.Divide(Euros(1D), 3D).ValorSinRedondear)
-        ' A divisor past 2.8e14 used to overflow when it was squared.
+        ' Large sums divide without overflowing.
         Assert.Equal(0.333333333D, (Euros(1000000000000000D) / Euros(3000000000000000D)).ValorSinRedondear)
         Assert.Throws(Of DivideByZeroException)(Function() Euros(1D) / 0D)
     End Sub
