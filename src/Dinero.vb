@@ -806,7 +806,7 @@ Public Structure Dinero
         Call Dinero.ComprobacionMismaMoneda(d1, d2)
 
         ' El divisor no puede ser cero
-        If (d2.Valor = Decimal.Zero) Then
+        If (d2.ValorSinRedondear = Decimal.Zero) Then
             Throw New DivideByZeroException("El divisor es cero")
         End If
 
@@ -2281,9 +2281,11 @@ CType(System.Globalization.NumberFormatInfo.CurrentInfo.NegativeSign, Char)
     ''' formato de [format] no es reconocido.</exception>
     Public Overloads Function ToString(ByVal format As String) As String
         If (System.String.IsNullOrEmpty(format)) Then
-            ' format is a composite format string. "{0:N2}" works, while a bare specifier such as
-            ' "N2" comes back as literal text. The value's own culture is used, as in ToString().
+            ' format is a composite format string such as "{0:N2}", or a bare specifier such as
+            ' "N2". The value's own culture is used, as in ToString().
             format = "{0:C}"
+        ElseIf (format.IndexOf("{"c) < 0) Then
+            format = "{0:" & format & "}"
         End If
         Return String.Format(Me.CultureInfo, format, Me.ValorSinRedondear)
     End Function
@@ -2306,8 +2308,10 @@ CType(System.Globalization.NumberFormatInfo.CurrentInfo.NegativeSign, Char)
          ) As String Implements IFormattable.ToString
         If (System.String.IsNullOrEmpty(format)) Then
             format = "{0:C}"
+        ElseIf (format.IndexOf("{"c) < 0) Then
+            format = "{0:" & format & "}"
         End If
-        ' Follows the same composite-format rule as the overload above. A Nothing provider falls
+        ' Follows the same format rule as the overload above. A Nothing provider falls
         ' back to the thread's culture.
         Return String.Format(provider, format, Me.ValorSinRedondear)
     End Function

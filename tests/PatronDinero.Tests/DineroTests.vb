@@ -261,6 +261,8 @@ Public Class DineroTests
         Dim d As Dinero = Euros(12.345D)
         Assert.Equal("12,35 €", d.ToString())
         Assert.Equal("12,35", d.ToString("{0:N2}"))
+        Assert.Equal("12,35", d.ToString("N2"))
+        Assert.Equal("12,35", String.Format(New Globalization.CultureInfo("es-ES"), "{0:N2}", d))
         Assert.Equal("12,35 €", d.ToString(""))
         Assert.Equal("12,35", d.ToString("{0:N2}", New Globalization.CultureInfo("es-ES")))
         Assert.Equal("$12.35", d.ToString(Nothing, New Globalization.CultureInfo("en-US")))
