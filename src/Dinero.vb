@@ -1158,8 +1158,8 @@ Public Structure Dinero
                                              Decimal)
 
         ' As in the other operations, the result keeps d1's culture.
-        Dim returvValor As New Dinero(valorPotencia, d1.CultureInfo)
-        Return returvValor
+        Dim returnValue As New Dinero(valorPotencia, d1.CultureInfo)
+        Return returnValue
 
     End Function
 
@@ -1587,7 +1587,7 @@ Public Structure Dinero
         'Cuidao
         Dim positiveSign As Char = _
             CType(System.Globalization.NumberFormatInfo.CurrentInfo.PositiveSign, Char)
-        Dim isNegativeSign As Char = _
+        Dim negativeSign As Char = _
 CType(System.Globalization.NumberFormatInfo.CurrentInfo.NegativeSign, Char)
 
         Dim separadorDeDecimal As Char = _
@@ -1619,8 +1619,8 @@ CType(System.Globalization.NumberFormatInfo.CurrentInfo.NegativeSign, Char)
             s = positiveSign & "0" & s.Substring(1, s.Length - 1)
         End If
         If _
-            s.IndexOf(isNegativeSign & separadorDeDecimal, StringComparison.OrdinalIgnoreCase) = 0 Then
-            s = isNegativeSign & "0" & s.Substring(1, s.Length - 1)
+            s.IndexOf(negativeSign & separadorDeDecimal, StringComparison.OrdinalIgnoreCase) = 0 Then
+            s = negativeSign & "0" & s.Substring(1, s.Length - 1)
         End If
 
         ' '' No se permiten dos separadores de grupos seguidos
@@ -1687,15 +1687,15 @@ CType(System.Globalization.NumberFormatInfo.CurrentInfo.NegativeSign, Char)
 
         'Compruebo si el signo es positivo o negativo
         'Miro Si Tiene signo Negative o Positive
-        Dim arrobaS As Char ' recorro la cadena, para ver cosas
+        Dim caracterLeido As Char ' recorro la cadena, para ver cosas
         ' Counts both signs anywhere in the text. More than one, as in "--5" or "+-5", raises
         ' ArgumentException rather than FormatException.
         Dim contadorSignos As Int32 = 0
-        For Each arrobaS In s
-            If (arrobaS = positiveSign) Then
+        For Each caracterLeido In s
+            If (caracterLeido = positiveSign) Then
                 contadorSignos += 1
             End If
-            If (arrobaS = isNegativeSign) Then
+            If (caracterLeido = negativeSign) Then
                 contadorSignos += 1
             End If
         Next
@@ -1711,7 +1711,7 @@ CType(System.Globalization.NumberFormatInfo.CurrentInfo.NegativeSign, Char)
                         )
                 .Append(positiveSign)
                 .Append("/")
-                .Append(isNegativeSign)
+                .Append(negativeSign)
                 .Append("] no esta permitido mas de un signo")
             End With
             'Lanzo la excepción
@@ -1720,7 +1720,7 @@ CType(System.Globalization.NumberFormatInfo.CurrentInfo.NegativeSign, Char)
 
         'Compruebo si el signo es positivo o negativo
         If ((contadorSignos = 1) AndAlso s.IndexOf(positiveSign, 0) <> -1 AndAlso _
-            s.IndexOf(isNegativeSign, 0) <> -1) Then
+            s.IndexOf(negativeSign, 0) <> -1) Then
             Throw New FormatException("Los signos + y - tienen que estar al primnicipo de la cadena")
         End If
 
@@ -1731,7 +1731,7 @@ CType(System.Globalization.NumberFormatInfo.CurrentInfo.NegativeSign, Char)
             If (caracter = positiveSign) Then
                 contadorSignos += 1
             End If
-            If (caracter = isNegativeSign) Then
+            If (caracter = negativeSign) Then
                 contadorSignos += 1
             End If
             ' Letters raise ArgumentException, so currency codes and exponent forms such as "1E5"
@@ -1796,14 +1796,14 @@ CType(System.Globalization.NumberFormatInfo.CurrentInfo.NegativeSign, Char)
     (contadorComas = 1)) Then
 
                 'Me tienen que ir delante los puntos y detrás las comas
-                Dim index1 As Int32 = 0
-                Dim index2 As Int32 = 0
+                Dim posicionDeLaComa As Int32 = 0
+                Dim posicionDelPunto As Int32 = 0
 
-                index2 = s.IndexOf("."c, 0)
-                index1 = s.IndexOf(","c, 0)
+                posicionDelPunto = s.IndexOf("."c, 0)
+                posicionDeLaComa = s.IndexOf(","c, 0)
 
                 'Si el primer punto está detrás de la coma debo hacer el cambio
-                If (index2 > index1) Then
+                If (posicionDelPunto > posicionDeLaComa) Then
                     ' A lone comma before a lone point is read as point-decimal style, so
                     ' "1,234.5" becomes "1.234,5". Text such as "1.234,5" is left as it is.
                     s = s.Replace(","c, "A"c)
