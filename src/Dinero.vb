@@ -586,8 +586,8 @@ Public Structure Dinero
         '------------------------------------------------
 
         'Entera es d1 y d2
-        Dim d1entera As Decimal = CType(d1.ValorParteEntera, Decimal)
-        Dim d2entera As Decimal = CType(d2.ValorParteEntera, Decimal)
+        Dim d1entera As Decimal = d1.ValorParteEntera
+        Dim d2entera As Decimal = d2.ValorParteEntera
 
         'Decimales el d1 y el d2
         Dim d1Decimal As Decimal = d1.ValorParteDecimal()
@@ -609,9 +609,7 @@ Public Structure Dinero
         returnValue = (d1entera + d2entera) + (d1Decimal + d2Decimal)
 
         ' The result keeps the culture of d1, whatever the thread's culture.
-        Dim temporal As New Dinero(returnValue, d1.CultureInfo)
-
-        Return temporal
+        Return New Dinero(returnValue, d1.CultureInfo)
 
     End Function
 
@@ -628,8 +626,7 @@ Public Structure Dinero
     Public Shared Function Add(ByVal d1 As Dinero, ByVal value As Decimal) As Dinero
         ' The plain number takes d1's culture, so the currency check inside Add always passes. It
         ' must still fit the Int64 range.
-        Dim temporal As New Dinero(value, d1.CultureInfo)
-        Return Dinero.Add(d1, temporal)
+        Return Dinero.Add(d1, New Dinero(value, d1.CultureInfo))
     End Function
 
     ''' <summary>
@@ -685,8 +682,7 @@ Public Structure Dinero
     ''' no estan devueltas en la misma moneda</exception> 
     Public Shared Function Subtract(ByVal d1 As Dinero, ByVal value As Decimal) As Dinero
         ' The number takes d1's culture before it is negated and added.
-        Dim temporal As New Dinero(value, d1.CultureInfo)
-        Return Dinero.Subtract(d1, temporal)
+        Return Dinero.Subtract(d1, New Dinero(value, d1.CultureInfo))
     End Function
 
     'D1 * D2 
@@ -720,8 +716,8 @@ Public Structure Dinero
         ' '((Decimal1 * Parte Entera) + 
         ' ' Decimal1 * Decimal2)
 
-        Dim d1entera As Decimal = CType(d1.ValorParteEntera, Decimal)
-        Dim d2entera As Decimal = CType(d2.ValorParteEntera, Decimal)
+        Dim d1entera As Decimal = d1.ValorParteEntera
+        Dim d2entera As Decimal = d2.ValorParteEntera
 
         'Decimales el d1 y el d2
         Dim d1Decimal As Decimal = d1.ValorParteDecimal()
@@ -738,9 +734,7 @@ Public Structure Dinero
         returnValue = d1entera * d2entera + d1entera * d2Decimal + d1Decimal * d2entera + d1Decimal * d2Decimal
 
         ' As in Add, the result keeps the culture of d1.
-        Dim temporal As New Dinero(returnValue, d1.CultureInfo)
-
-        Return temporal
+        Return New Dinero(returnValue, d1.CultureInfo)
     End Function
 
     ''' <summary>
@@ -756,8 +750,7 @@ Public Structure Dinero
     Public Shared Function Multiply(ByVal d1 As Dinero, ByVal value As Decimal) As Dinero
         ' The factor is stored as a Dinero first, so it must fit the Int64 range and loses digits
         ' past the ninth decimal: 1.0000000001 becomes 1.
-        Dim temporal As New Dinero(value, d1.CultureInfo)
-        Return Dinero.Multiply(d1, temporal)
+        Return Dinero.Multiply(d1, New Dinero(value, d1.CultureInfo))
     End Function
 
     ''' <summary>
@@ -815,8 +808,8 @@ Public Structure Dinero
         '------------------------------------------------
 
         'Entera es d1 y d2
-        Dim d1entera As Decimal = CType(d1.ValorParteEntera, Decimal)
-        Dim d2entera As Decimal = CType(d2.ValorParteEntera, Decimal)
+        Dim d1entera As Decimal = d1.ValorParteEntera
+        Dim d2entera As Decimal = d2.ValorParteEntera
 
         'Decimales el d1 y el d2
         Dim d1Decimal As Decimal = d1.ValorParteDecimal()
@@ -843,9 +836,7 @@ Public Structure Dinero
         ' nine decimals, so 1 / 3 is stored as 0.333333333.
         returnValue = dividendo / divisor
 
-        Dim temporal As New Dinero(returnValue, d1.CultureInfo)
-
-        Return temporal
+        Return New Dinero(returnValue, d1.CultureInfo)
     End Function
 
     ''' <summary>
@@ -897,8 +888,7 @@ Public Structure Dinero
     ''' <value>Un número de Tipo Dinero creado a partir de [Int64.MaxValue].</value>
     Public Shared ReadOnly Property MaxValue() As Dinero
         Get
-            Dim temporal As New Dinero(Int64.MaxValue)
-            Return temporal
+            Return New Dinero(Int64.MaxValue)
         End Get
     End Property
 
@@ -989,10 +979,8 @@ Public Structure Dinero
     End Function
 
     Public Shared Function GetBits(ByVal d As Dinero) As Int32()
-        Dim temporal As Decimal = Nothing
         ' Gives the bits of the full stored value, not of the rounded Valor.
-        temporal = d.ToDecimal()
-        Return System.Decimal.GetBits(temporal)
+        Return System.Decimal.GetBits(d.ToDecimal())
     End Function
 
     ''' <summary>
@@ -1065,8 +1053,7 @@ Public Structure Dinero
     ''' </summary>
     ''' <returns>Dinero redondeado</returns>
     Public Function DigitosDecimalesAjustarAMoneda() As Dinero
-        Dim temporal As New Dinero(Me)
-        temporal = Dinero.DigitosDecimalesAjustarAMoneda(temporal)
+        Dim temporal As Dinero = Dinero.DigitosDecimalesAjustarAMoneda(Me)
         Me._ParteEntera = temporal._ParteEntera
         Me._ParteDecimal = temporal._ParteDecimal
         Return Me
@@ -1200,9 +1187,7 @@ Public Structure Dinero
     ''' <param name="d">El número del dinero</param>
     ''' <returns>El valor del dinero</returns>
     Public Shared Function Plus(ByVal d As Dinero) As Dinero
-        Dim temporal As New Dinero(d)
-        temporal._ParteEntera = d._ParteEntera
-        Return temporal
+        Return New Dinero(d)
     End Function
 
     ''' <summary>
@@ -1315,9 +1300,8 @@ Public Structure Dinero
     ''' <returns>Devuelve una copia del dato de tipo dinero</returns>
     Public Function Clone() As Dinero
         'Al ser un tipo valor, la asignación ya crea una copia completa
-        Dim copia As Dinero = Me
         ' Copying a structure copies its fields, so both copies share the same CultureInfo object.
-        Return copia
+        Return Me
     End Function
 
     ''' <summary>
@@ -1327,8 +1311,7 @@ Public Structure Dinero
     Public Shadows Function MemberwiseClone() As Object
         ' Rebuilt from Valor, so digits past the currency's decimals are lost: 1.004 in es-ES
         ' clones as 1.00. Clone keeps every stored digit.
-        Dim temporal As New Dinero(Me.Valor, Me.CultureInfo)
-        Return temporal
+        Return New Dinero(Me.Valor, Me.CultureInfo)
     End Function
 
 #End Region
@@ -1496,8 +1479,7 @@ Public Structure Dinero
             s = LimitarNueveDecimales(s)
 
             Dim convertidoADecimal As Decimal = Decimal.Parse(s)
-            Dim newValor As New Dinero(convertidoADecimal)
-            Return newValor
+            Return New Dinero(convertidoADecimal)
         Catch ex As Exception
             Throw
         End Try
@@ -1507,8 +1489,7 @@ Public Structure Dinero
                                  ByVal style As System.Globalization.NumberStyles) As Dinero
         Try
             Dim convertidoADecimal As Decimal = Decimal.Parse(s, style)
-            Dim newValor As New Dinero(convertidoADecimal)
-            Return newValor
+            Return New Dinero(convertidoADecimal)
         Catch ex As Exception
             Throw
         End Try
@@ -1520,8 +1501,7 @@ Public Structure Dinero
             ' These overloads skip the text cleaning and the nine-decimal cut. FromDecimal still
             ' drops digits past nine decimals and rejects values outside the Int64 range. The
             ' result takes the thread's current culture, whatever provider read the text.
-            Dim newValor As New Dinero(convertidoADecimal)
-            Return newValor
+            Return New Dinero(convertidoADecimal)
         Catch ex As Exception
             Throw
         End Try
@@ -1530,8 +1510,7 @@ Public Structure Dinero
     Public Shared Function Parse(ByVal s As String, ByVal style As System.Globalization.NumberStyles, ByVal provider As IFormatProvider) As Dinero
         Try
             Dim convertidoADecimal As Decimal = Decimal.Parse(s, style, provider)
-            Dim newValor As New Dinero(convertidoADecimal)
-            Return newValor
+            Return New Dinero(convertidoADecimal)
         Catch ex As Exception
             Throw
         End Try
@@ -2171,7 +2150,7 @@ CType(System.Globalization.NumberFormatInfo.CurrentInfo.NegativeSign, Char)
     ''' <returns>El valor de tipo dinero</returns>
     Public Shared Widening Operator CType(ByVal value As Int16) As Dinero
         ' Widening, so any Int16 becomes a Dinero implicitly, in the thread's current culture.
-        Return New Dinero(CType(value, Int64), Globalization.CultureInfo.CurrentCulture)
+        Return New Dinero(value, Globalization.CultureInfo.CurrentCulture)
     End Operator
 
     ''' <summary>
@@ -2180,7 +2159,7 @@ CType(System.Globalization.NumberFormatInfo.CurrentInfo.NegativeSign, Char)
     ''' <param name="value">El valor de tipo Int32 que se va a convertir.</param>
     ''' <returns>El valor de tipo dinero</returns>
     Public Shared Widening Operator CType(ByVal value As Int32) As Dinero
-        Return New Dinero(CType(value, Int64), Globalization.CultureInfo.CurrentCulture)
+        Return New Dinero(value, Globalization.CultureInfo.CurrentCulture)
     End Operator
 
     ''' <summary>
@@ -2211,7 +2190,7 @@ CType(System.Globalization.NumberFormatInfo.CurrentInfo.NegativeSign, Char)
     ''' <returns>El valor de tipo dinero</returns>
     <CLSCompliant(False)> _
     Public Shared Widening Operator CType(ByVal value As SByte) As Dinero
-        Return New Dinero(CType(value, Int64), Globalization.CultureInfo.CurrentCulture)
+        Return New Dinero(value, Globalization.CultureInfo.CurrentCulture)
     End Operator
 
     ''' <summary>
@@ -2221,7 +2200,7 @@ CType(System.Globalization.NumberFormatInfo.CurrentInfo.NegativeSign, Char)
     ''' <returns>El valor de tipo dinero</returns>
     <CLSCompliant(False)> _
     Public Shared Widening Operator CType(ByVal value As UInt16) As Dinero
-        Return New Dinero(CType(value, Int64), Globalization.CultureInfo.CurrentCulture)
+        Return New Dinero(value, Globalization.CultureInfo.CurrentCulture)
     End Operator
 
     ''' <summary>
@@ -2231,7 +2210,7 @@ CType(System.Globalization.NumberFormatInfo.CurrentInfo.NegativeSign, Char)
     ''' <returns>El valor de tipo dinero</returns>
     <CLSCompliant(False)> _
     Public Shared Widening Operator CType(ByVal value As UInt32) As Dinero
-        Return New Dinero(CType(value, Int64), Globalization.CultureInfo.CurrentCulture)
+        Return New Dinero(value, Globalization.CultureInfo.CurrentCulture)
     End Operator
 
     ''' <summary>
@@ -2422,7 +2401,7 @@ CType(System.Globalization.NumberFormatInfo.CurrentInfo.NegativeSign, Char)
         Dim decimalEntero As Decimal = Nothing
         Dim decimalParteDecimal As Decimal = Nothing
 
-        decimalEntero = CType(Me.ValorParteEntera, Decimal)
+        decimalEntero = Me.ValorParteEntera
         decimalParteDecimal = Me.ValorParteDecimal
 
         ' ValorParteDecimal is the fraction's size, so it takes the sign of the sum: -3 and 0.25
