@@ -1,6 +1,6 @@
 ''' <summary>
-''' Una prueba por cada trabajo de shared/jobs.md (J1 a J17), y después las reglas en las que se
-''' apoyan. Cada prueba fija la cultura del hilo que necesita.
+''' Una prueba por cada trabajo que la estructura Dinero ofrece, y después las reglas en las que
+''' se apoyan. Cada prueba fija la cultura del hilo que necesita.
 ''' </summary>
 Public Class DineroTests
 
@@ -19,7 +19,7 @@ Public Class DineroTests
 #Region "Trabajos"
 
     <Fact>
-    Public Sub J1_CrearUnaCantidad()
+    Public Sub CrearUnaCantidad()
         CulturaDelHilo("es-ES")
         Dim d As New Dinero(12.345D, "ES-es")
         Assert.Equal(12.345D, d.ValorSinRedondear)
@@ -31,7 +31,7 @@ Public Class DineroTests
     End Sub
 
     <Fact>
-    Public Sub J2_LeerYFijarLaCantidad()
+    Public Sub LeerYFijarLaCantidad()
         CulturaDelHilo("es-ES")
         Dim d As Dinero = Euros(12.345D)
         Assert.Equal(12.34D, d.Valor)
@@ -47,7 +47,7 @@ Public Class DineroTests
     End Sub
 
     <Fact>
-    Public Sub J3_PaisDeLaCantidad()
+    Public Sub PaisDeLaCantidad()
         Dim d As Dinero = Euros(1D)
         Assert.Equal("Spain", d.PaisEnglishName())
         Assert.Equal("España", d.PaisNativeName())
@@ -56,7 +56,7 @@ Public Class DineroTests
     End Sub
 
     <Fact>
-    Public Sub J4_MonedaDeLaCantidad()
+    Public Sub MonedaDeLaCantidad()
         Dim d As Dinero = Euros(1D)
         Assert.Equal("EUR", d.MonedaIsoCurrencySymbol())
         Assert.Equal("Euro", d.MonedaEnglishName())
@@ -70,7 +70,7 @@ Public Class DineroTests
     End Sub
 
     <Fact>
-    Public Sub J5_Sumar()
+    Public Sub Sumar()
         CulturaDelHilo("es-ES")
         Assert.Equal(9.095D, (Euros(12.345D) + Euros(-3.25D)).ValorSinRedondear)
         Assert.Equal(9.095D, Dinero.Add(Euros(12.345D), -3.25D).ValorSinRedondear)
@@ -78,7 +78,7 @@ Public Class DineroTests
     End Sub
 
     <Fact>
-    Public Sub J6_Restar()
+    Public Sub Restar()
         CulturaDelHilo("es-ES")
         Assert.Equal(15.595D, (Euros(12.345D) - Euros(-3.25D)).ValorSinRedondear)
         Assert.Equal(15.595D, Dinero.Subtract(Euros(12.345D), -3.25D).ValorSinRedondear)
@@ -86,7 +86,7 @@ Public Class DineroTests
     End Sub
 
     <Fact>
-    Public Sub J7_Multiplicar()
+    Public Sub Multiplicar()
         CulturaDelHilo("es-ES")
         Assert.Equal(-40.12125D, (Euros(12.345D) * Euros(-3.25D)).ValorSinRedondear)
         Assert.Equal(-40.12125D, Dinero.Multiply(Euros(12.345D), -3.25D).ValorSinRedondear)
@@ -94,7 +94,7 @@ Public Class DineroTests
     End Sub
 
     <Fact>
-    Public Sub J8_Dividir()
+    Public Sub Dividir()
         CulturaDelHilo("es-ES")
         Assert.Equal(3D, (Euros(7.5D) / Euros(2.5D)).ValorSinRedondear)
         Assert.Equal(0.333333333D, Dinero.Divide(Euros(1D), 3D).ValorSinRedondear)
@@ -104,7 +104,7 @@ Public Class DineroTests
     End Sub
 
     <Fact>
-    Public Sub J9_PotenciaSignoEInverso()
+    Public Sub PotenciaSignoEInverso()
         CulturaDelHilo("es-ES")
         Assert.Equal(8D, (Euros(2D) ^ Euros(3D)).ValorSinRedondear)
         Assert.Equal(-12.345D, (-Euros(12.345D)).ValorSinRedondear)
@@ -116,7 +116,7 @@ Public Class DineroTests
     End Sub
 
     <Fact>
-    Public Sub J10_RedondearYCortar()
+    Public Sub RedondearYCortar()
         CulturaDelHilo("es-ES")
         Assert.Equal(2D, Dinero.Round(Euros(2.5D)).ValorSinRedondear)
         Assert.Equal(3D, Dinero.Round(Euros(2.5D), MidpointRounding.AwayFromZero).ValorSinRedondear)
@@ -140,7 +140,7 @@ Public Class DineroTests
     End Sub
 
     <Fact>
-    Public Sub J11_Constantes()
+    Public Sub Constantes()
         CulturaDelHilo("fr-FR")
         Assert.True(Dinero.Zero.IsZero())
         Assert.True(Dinero.One.IsOne())
@@ -151,7 +151,7 @@ Public Class DineroTests
     End Sub
 
     <Fact>
-    Public Sub J12_Comparar()
+    Public Sub Comparar()
         CulturaDelHilo("es-ES")
         Assert.True(Euros(1.004D) = Euros(1.001D))
         Assert.False(Euros(1D) <> New Dinero(1D, "fr-FR"))
@@ -177,7 +177,7 @@ Public Class DineroTests
     End Sub
 
     <Fact>
-    Public Sub J13_LeerTexto()
+    Public Sub LeerTexto()
         CulturaDelHilo("es-ES")
         Assert.Equal(1234.56D, Dinero.Parse("1.234,56").ValorSinRedondear)
         Assert.Equal(1234.56D, Dinero.Parse("1,234.56").ValorSinRedondear)
@@ -195,7 +195,7 @@ Public Class DineroTests
     End Sub
 
     <Fact>
-    Public Sub J14_ConvertirANumeros()
+    Public Sub ConvertirANumeros()
         CulturaDelHilo("es-ES")
         Dim d As Dinero = Euros(12.345D)
         Assert.Equal(12.34D, CType(d, Decimal))
@@ -234,7 +234,7 @@ Public Class DineroTests
     End Sub
 
     <Fact>
-    Public Sub J15_ConvertirDesdeNumeros()
+    Public Sub ConvertirDesdeNumeros()
         CulturaDelHilo("es-ES")
         Dim d As Dinero = 5
         Assert.Equal(5D, d.ValorSinRedondear)
@@ -256,7 +256,7 @@ Public Class DineroTests
     End Sub
 
     <Fact>
-    Public Sub J16_Formatear()
+    Public Sub Formatear()
         CulturaDelHilo("en-US")
         Dim d As Dinero = Euros(12.345D)
         Assert.Equal("12,35 €", d.ToString())
@@ -270,7 +270,7 @@ Public Class DineroTests
     End Sub
 
     <Fact>
-    Public Sub J17_CopiarYLiberar()
+    Public Sub CopiarYLiberar()
         CulturaDelHilo("es-ES")
         Dim d As Dinero = Euros(12.345D)
         Assert.Equal(12.345D, d.Clone().ValorSinRedondear)
