@@ -355,7 +355,7 @@ Public Structure Dinero
         End If
 
         Dim returnValue As String = String.Empty
-        Dim viaja As Boolean = False
+        Dim encontrada As Boolean = False
 
         ' Walks every specific culture the platform knows and matches the name without regard to
         ' case.
@@ -363,7 +363,7 @@ Public Structure Dinero
             If (cultura.Name.ToUpper() = value.ToUpper()) Then
                 ' Returns the platform's own spelling of the name, not the caller's.
                 returnValue = cultura.Name
-                viaja = True
+                encontrada = True
                 If (Not cultura.IsNeutralCulture) Then
                     Exit For
                 Else
@@ -374,7 +374,7 @@ Public Structure Dinero
         Next
 
         ' No specific culture matched, so the name is rejected with ArgumentException.
-        If (Not viaja) Then
+        If (Not encontrada) Then
             Throw New ArgumentException(ControlExistenciaCulturaMontarMensajeError(value, _
                                                                  "No es una cultura valida."))
         End If
