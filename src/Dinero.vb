@@ -1145,8 +1145,7 @@ Public Structure Dinero
                                              Decimal)
 
         ' As in the other operations, the result keeps d1's culture.
-        Dim returnValue As New Dinero(valorPotencia, d1.CultureInfo)
-        Return returnValue
+        Return New Dinero(valorPotencia, d1.CultureInfo)
 
     End Function
 
